@@ -216,7 +216,7 @@ Module M_Functions
 
 #Region "Extrude"
     Public Sub Extrude()
-        Dim pFact As Factory
+        Dim pFact As HybridShapeFactory
         Dim stSelectionObj As Object
         Dim referenceExtrude As Reference
         Dim referenceCurve1 As Reference
