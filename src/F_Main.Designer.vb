@@ -36,6 +36,9 @@ Partial Class F_Main
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.ToolTip_TB_Surface = New System.Windows.Forms.ToolTip(Me.components)
+        Me.BTN_Combine = New System.Windows.Forms.Button()
+        Me.BTN_Fill = New System.Windows.Forms.Button()
+        Me.BTN_Extrude = New System.Windows.Forms.Button()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
         Me.SuspendLayout()
@@ -144,11 +147,47 @@ Partial Class F_Main
         Me.GroupBox2.TabIndex = 18
         Me.GroupBox2.TabStop = False
         '
+        'BTN_Combine
+        '
+        Me.BTN_Combine.BackColor = System.Drawing.SystemColors.Window
+        Me.BTN_Combine.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BTN_Combine.Location = New System.Drawing.Point(54, 267)
+        Me.BTN_Combine.Name = "BTN_Combine"
+        Me.BTN_Combine.Size = New System.Drawing.Size(75, 23)
+        Me.BTN_Combine.TabIndex = 19
+        Me.BTN_Combine.Text = "Combine"
+        Me.BTN_Combine.UseVisualStyleBackColor = False
+        '
+        'BTN_Fill
+        '
+        Me.BTN_Fill.BackColor = System.Drawing.SystemColors.Window
+        Me.BTN_Fill.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BTN_Fill.Location = New System.Drawing.Point(135, 267)
+        Me.BTN_Fill.Name = "BTN_Fill"
+        Me.BTN_Fill.Size = New System.Drawing.Size(75, 23)
+        Me.BTN_Fill.TabIndex = 20
+        Me.BTN_Fill.Text = "Fill"
+        Me.BTN_Fill.UseVisualStyleBackColor = False
+        '
+        'BTN_Extrude
+        '
+        Me.BTN_Extrude.BackColor = System.Drawing.SystemColors.Window
+        Me.BTN_Extrude.FlatStyle = System.Windows.Forms.FlatStyle.Flat
+        Me.BTN_Extrude.Location = New System.Drawing.Point(216, 267)
+        Me.BTN_Extrude.Name = "BTN_Extrude"
+        Me.BTN_Extrude.Size = New System.Drawing.Size(75, 23)
+        Me.BTN_Extrude.TabIndex = 21
+        Me.BTN_Extrude.Text = "Extrude"
+        Me.BTN_Extrude.UseVisualStyleBackColor = False
+        '
         'F_Main
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(384, 302)
+        Me.Controls.Add(Me.BTN_Extrude)
+        Me.Controls.Add(Me.BTN_Fill)
+        Me.Controls.Add(Me.BTN_Combine)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.BTN_Font)
@@ -178,5 +217,8 @@ Partial Class F_Main
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
     Friend WithEvents ToolTip_TB_Surface As System.Windows.Forms.ToolTip
+    Friend WithEvents BTN_Combine As System.Windows.Forms.Button
+    Friend WithEvents BTN_Fill As System.Windows.Forms.Button
+    Friend WithEvents BTN_Extrude As System.Windows.Forms.Button
 
 End Class

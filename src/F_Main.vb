@@ -66,19 +66,19 @@ Public Class F_Main
 
     End Sub
 
-    Private Sub BTN_Combine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Combine_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Combine.Click
 
         M_Functions.Combine()
 
     End Sub
 
-    Private Sub BTN_Fill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Fill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Fill.Click
 
         M_Functions.Fill()
 
     End Sub
 
-    Private Sub BTN_Extrude_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BTN_Extrude_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BTN_Extrude.Click
 
         M_Functions.Extrude()
 

@@ -162,11 +162,9 @@ Module M_Functions
             Items(0) = "Sketch"
             mySelection.Clear()
             resultat = mySelection.SelectElement2(Items, "sketch", False) ' /1.user select his sketch in  the 3d
-            SA_Sketch1 = myPart.CreateReferenceFromObject(mySelection.Item(1).Value)
-
-        Else
-            SA_Sketch1 = myPart.CreateReferenceFromObject(F_Main.Sketch1)
+            F_Main.Sketch1 = mySelection.Item(1).Value
         End If
+        SA_Sketch1 = myPart.CreateReferenceFromObject(F_Main.Sketch1)
 
         Items(0) = "Edge"
         mySelection.Clear()

@@ -110,4 +110,59 @@ Public Class JobsTests
         Assert.Null(form.Sketch1)
     End Sub
 
+    <Fact>
+    Public Sub CombineJoinsTheInsertedSketchWithAPickedEdgeInItsSet()
+        Dim form = Start("Part")
+        Insert(form, "Face.1", "C")
+        Typed("Edge.2")
+        form.BTN_Combine.PerformClick()
+        Assert.Same(form.Sketch1, form.hybridShapeCombine1.Inputs(0).Parent)
+        Assert.Equal("Edge.2", form.hybridShapeCombine1.Inputs(1).Parent.Name)
+        Assert.Same(form.Sketch1.Parent.Parent, form.hybridShapeCombine1.Parent)
+    End Sub
+
+    <Fact>
+    Public Sub CombineTakesAPickedSketchWhenNoTextWasInserted()
+        Dim form = Start("Part")
+        Typed("Sketch.1", "Edge.1")
+        form.BTN_Combine.PerformClick()
+        Assert.Equal("Sketch.1", form.Sketch1.Name)
+        Assert.Same(form.Sketch1, form.hybridShapeCombine1.Inputs(0).Parent)
+    End Sub
+
+    <Fact>
+    Public Sub FillIsBoundedByTheCombine()
+        Dim form = Start("Part")
+        Insert(form, "Face.2", "F")
+        Typed("Edge.1")
+        form.BTN_Combine.PerformClick()
+        form.BTN_Fill.PerformClick()
+        Assert.Same(form.hybridShapeCombine1, form.hybridShapeFill1.Inputs(0).Parent)
+        Assert.Equal(0, form.hybridShapeFill1.Continuity)
+        Assert.Same(form.Sketch1.Parent.Parent, form.hybridShapeFill1.Parent)
+    End Sub
+
+    <Fact>
+    Public Sub ExtrudeRaisesTheFillAlongItsTangentPlane()
+        Dim form = Start("Part")
+        Insert(form, "Face.3", "E")
+        form.BTN_Fill.PerformClick()
+        form.BTN_Extrude.PerformClick()
+        Dim extrude As INFITF.AnyObject = form.Part1.InWorkObject
+        Dim direction As INFITF.AnyObject = extrude.Inputs(3)
+        Dim plane As INFITF.AnyObject = direction.Inputs(0).Parent
+        Dim point As INFITF.AnyObject = plane.Inputs(1).Parent
+        Assert.Same(form.Sketch1, form.hybridShapeFill1.Inputs(0).Parent)
+        Assert.Equal({form.hybridShapeFill1, 75.9, 0.0}, {extrude.Inputs(0).Parent, extrude.Inputs(1), extrude.Inputs(2)})
+        Assert.Same(form.hybridShapeFill1, plane.Inputs(0).Parent)
+        Assert.True(point.Hidden AndAlso plane.Hidden AndAlso Not extrude.Hidden)
+    End Sub
+
+    <Fact>
+    Public Sub ExtrudeRefusesBeforeAnyFill()
+        Dim form = Start("Part")
+        PickFace(form, "Face.1")
+        Assert.NotNull(Answer(Sub() form.BTN_Extrude.PerformClick(), "OK"))
+    End Sub
+
 End Class
