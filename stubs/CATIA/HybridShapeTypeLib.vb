@@ -64,7 +64,7 @@ Namespace HybridShapeTypeLib
         Inherits AnyObject
 
         Friend Overrides Function Label() As String
-            Return "direction (" & Line().Substring(2) & ")"
+            Return "direction (" & InputsText() & ")"
         End Function
     End Class
 

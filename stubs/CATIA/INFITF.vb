@@ -40,9 +40,12 @@ Namespace INFITF
             Return Name
         End Function
 
+        Friend Function InputsText() As String
+            Return String.Join(", ", Inputs.Select(Function(i) If(TypeOf i Is AnyObject, DirectCast(i, AnyObject).Label(), CStr(i))))
+        End Function
+
         Friend Overridable Function Line() As String
-            Return Name & If(Hidden, " (hidden)", "") & If(Inputs.Count = 0, "", ": " & String.Join(", ", Inputs.Select(
-                Function(i) If(TypeOf i Is AnyObject, DirectCast(i, AnyObject).Label(), CStr(i)))))
+            Return Name & If(Hidden, " (hidden)", "") & If(Inputs.Count = 0, "", ": " & InputsText())
         End Function
 
         Friend Sub Print(Optional indent As String = "")
@@ -104,7 +107,6 @@ Namespace INFITF
         Inherits AnyObject
 
         Friend Sub New(element As AnyObject)
-            Name = element.Name
             Parent = element
         End Sub
 
