@@ -115,8 +115,8 @@ Public Class F_Main
         ' name is filled in.
         Me.Hide()
         M_Functions.SelectFace()
-        ' This relies on SelectFace having set reference1.
-        Me.TB_Surface.Text = M_Functions.reference1.Parent.Name
+        ' Before any face was picked, a cancelled selection leaves reference1 unset and the box empty.
+        If M_Functions.reference1 IsNot Nothing Then Me.TB_Surface.Text = M_Functions.reference1.Parent.Name
         Me.Show()
     End Sub
 

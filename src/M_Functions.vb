@@ -116,7 +116,7 @@ Module M_Functions
         DraftingsheetSche = DraftingsShsSche.Item(1)
 
         Dim DraftingViewsSche = DraftingsheetSche.Views
-        Dim clsDlcd = DraftingViewsSche.Item("Hauptansicht")
+        Dim clsDlcd = DraftingViewsSche.Item("Main View")
 
 
         oSel1.Add(clsDlcd)

@@ -57,6 +57,9 @@ Public Class JobsTests
     <Fact>
     Public Sub PickInAPartShowsTheFaceAndTakesThePart()
         Dim form = Start("Part")
+        M_Functions.reference1 = Nothing
+        PickFace(form, "")
+        Assert.True(form.Visible AndAlso form.TB_Surface.Text = "")
         PickFace(form, "Face.2")
         Assert.Equal("Face.2", form.TB_Surface.Text)
         Assert.Same(form.CATIA.ActiveDocument.Part, form.Part1)

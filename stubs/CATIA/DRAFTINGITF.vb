@@ -28,10 +28,10 @@ Namespace DRAFTINGITF
             IO.File.WriteAllLines(FileName, dxf)
         End Sub
 
-        ' Opening a DXF file makes a drawing whose view is named as the German CATIA names it.
+        ' Opening a DXF file makes a drawing whose view is named as in a new drawing.
         Friend Shared Function Read(FileName As String) As DrawingDocument
-            Dim doc As New DrawingDocument("Hauptansicht") With {.Name = FileName}
-            Dim view = DirectCast(doc.Sheets.Item(1).Views.Item("Hauptansicht"), DrawingView)
+            Dim doc As New DrawingDocument("Main View") With {.Name = FileName}
+            Dim view = DirectCast(doc.Sheets.Item(1).Views.Item("Main View"), DrawingView)
             Dim lines = IO.File.ReadAllLines(FileName)
             Dim t As DrawingText = Nothing
             For i = 0 To lines.Length - 2 Step 2
