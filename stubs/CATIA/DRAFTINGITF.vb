@@ -8,8 +8,8 @@ Namespace DRAFTINGITF
         Inherits Document
         Public Sheets As New DrawingSheets
 
-        Friend Sub New(view As String)
-            Sheets.Append(New DrawingSheet With {.Name = "Sheet.1"}).Views.Append(New DrawingView With {.Name = view})
+        Friend Sub New()
+            Sheets.Append(New DrawingSheet With {.Name = "Sheet.1"}).Views.Append(New DrawingView With {.Name = "Main View"})
         End Sub
 
         Private Function Texts() As IEnumerable(Of DrawingText)
@@ -28,10 +28,10 @@ Namespace DRAFTINGITF
             IO.File.WriteAllLines(FileName, dxf)
         End Sub
 
-        ' Opening a DXF file makes a drawing whose view is named as in a new drawing.
+        ' Opening a DXF file makes a drawing like a new one, with the file's texts in its view.
         Friend Shared Function Read(FileName As String) As DrawingDocument
-            Dim doc As New DrawingDocument("Main View") With {.Name = FileName}
-            Dim view = DirectCast(doc.Sheets.Item(1).Views.Item("Main View"), DrawingView)
+            Dim doc As New DrawingDocument With {.Name = FileName}
+            Dim view = doc.Sheets.Item(1).Views.Item(1)
             Dim lines = IO.File.ReadAllLines(FileName)
             Dim t As DrawingText = Nothing
             For i = 0 To lines.Length - 2 Step 2

@@ -84,7 +84,7 @@ Namespace INFITF
         Inherits AnyObject
 
         Public Function Add(DocumentType As String) As Document
-            Return Append(New DRAFTINGITF.DrawingDocument("Main View") With {.Name = "Drawing" & Children.Count})
+            Return Append(New DRAFTINGITF.DrawingDocument With {.Name = "Drawing" & Children.Count})
         End Function
 
         Public Function Open(FileName As String) As Document
