@@ -60,38 +60,38 @@ Module M_Functions
     Public Sub Create3DText()
 
         Dim sketch1
-        Dim DoccAC As [Documents]
+        Dim Documents1 As [Documents]
         Dim DocDT, Copydoc As DrawingDocument
         Dim DraftingShs As [DrawingSheets]
         Dim Draftingsheet As DrawingSheet
         Dim dText As DrawingText
-        Dim dicsdd As DrawingView
+        Dim DraftingView As DrawingView
         Dim DraftingViews As DrawingViews
-        Dim nStream As String
-        Dim DraftingTextsc As DrawingTexts
+        Dim dxfPath As String
+        Dim DraftingTexts As DrawingTexts
         Dim DraftingsShsSche As DrawingSheets
         Dim DraftingsheetSche As DrawingSheet
         Dim ol As Document
 
         sketch1 = F_Main.Part1.InWorkObject
 
-        DoccAC = F_Main.CATIA.Documents
-        DocDT = DoccAC.Add("Drawing")
+        Documents1 = F_Main.CATIA.Documents
+        DocDT = Documents1.Add("Drawing")
         DraftingShs = DocDT.Sheets
         Draftingsheet = DraftingShs.Item(1)
         ' Scale 1 keeps the font size as the size of the lettering in the DXF file and so in the
         ' sketch.
         Draftingsheet.Scale = 1
         DraftingViews = Draftingsheet.Views
-        dicsdd = DraftingViews.Item("Main View")
-        DraftingTextsc = dicsdd.Texts
-        dText = DraftingTextsc.Add(F_Main.TB_Text.Text, 0, 0)
+        DraftingView = DraftingViews.Item("Main View")
+        DraftingTexts = DraftingView.Texts
+        dText = DraftingTexts.Add(F_Main.TB_Text.Text, 0, 0)
 
         'with fonts something more or less
         If (F_Main.Font1 IsNot Nothing) Then
-            Dim fi = 100.5
+            Dim fontSize = 100.5
             ' The 0, 0 range applies the size to the whole string.
-            dText.SetFontSize(0, 0, fi)
+            dText.SetFontSize(0, 0, fontSize)
             ' If the font is not available, the error is swallowed and the text keeps the default
             ' font.
             Try
@@ -102,13 +102,13 @@ Module M_Functions
         End If
         ' Exporting to DXF turns the drawing text into plain geometry. When this drawing is
         ' reopened, that geometry can be pasted into the part.
-        nStream = F_Main.TempDir + "\TEMP.dxf"
-        DocDT.ExportData(nStream, "dxf")
+        dxfPath = F_Main.TempDir + "\TEMP.dxf"
+        DocDT.ExportData(dxfPath, "dxf")
         ' The temporary drawing is closed first, so after Open the active document is the one
         ' built from the DXF file.
         DocDT.Close()
 
-        ol = DoccAC.Open(nStream)
+        ol = Documents1.Open(dxfPath)
         Copydoc = F_Main.CATIA.ActiveDocument
         Dim oSel1 = Copydoc.Selection
         oSel1.Clear()
@@ -116,10 +116,10 @@ Module M_Functions
         DraftingsheetSche = DraftingsShsSche.Item(1)
 
         Dim DraftingViewsSche = DraftingsheetSche.Views
-        Dim clsDlcd = DraftingViewsSche.Item("Main View")
+        Dim DraftingViewSche = DraftingViewsSche.Item("Main View")
 
 
-        oSel1.Add(clsDlcd)
+        oSel1.Add(DraftingViewSche)
         oSel1.Copy()
 
         Selection1.clear()
@@ -133,7 +133,7 @@ Module M_Functions
         Copydoc.Close()
 
         ' The DXF file is deleted only after the drawing opened from it has been closed.
-        System.IO.File.Delete(nStream)
+        System.IO.File.Delete(dxfPath)
     End Sub
 #End Region
 
@@ -189,7 +189,7 @@ Module M_Functions
 #Region "Fill"
     Public Sub Fill()
         Dim shapeFact As HybridShapeFactory
-        Dim mdRef As Reference
+        Dim boundRef As Reference
         shapeFact = F_Main.Part1.HybridShapeFactory
 
         F_Main.hybridShapeFill1 = shapeFact.AddNewFill
@@ -197,13 +197,13 @@ Module M_Functions
         ' itself.
         If F_Main.hybridShapeCombine1 IsNot Nothing Then
 
-            mdRef = F_Main.Part1.CreateReferenceFromObject(F_Main.hybridShapeCombine1)
+            boundRef = F_Main.Part1.CreateReferenceFromObject(F_Main.hybridShapeCombine1)
 
         Else
-            mdRef = F_Main.Part1.CreateReferenceFromObject(F_Main.Sketch1)
+            boundRef = F_Main.Part1.CreateReferenceFromObject(F_Main.Sketch1)
         End If
 
-        F_Main.hybridShapeFill1.AddBound(mdRef)
+        F_Main.hybridShapeFill1.AddBound(boundRef)
         F_Main.hybridShapeFill1.Continuity = 0
 
         F_Main.Sketch1.Parent.Parent.InsertHybridShape(F_Main.hybridShapeFill1)
@@ -217,8 +217,8 @@ Module M_Functions
         Dim pFact As HybridShapeFactory
         Dim stSelectionObj As Object
         Dim referenceExtrude As Reference
-        Dim referenceCurve1 As Reference
-        Dim referenceDirY As Reference
+        Dim referencePlane As Reference
+        Dim referencePoint As Reference
         Dim lengthDia As Double
         Dim stSelection10 As Selection
         Dim pVisSet1 As VisPropertySet
@@ -270,9 +270,9 @@ Module M_Functions
         ' The point is computed before the tangent plane that depends on it is built.
         F_Main.Part1.Update()
 
-        referenceDirY = F_Main.Part1.CreateReferenceFromObject(hybridPoint)
+        referencePoint = F_Main.Part1.CreateReferenceFromObject(hybridPoint)
 
-        planetangent1 = pFact.AddNewPlaneTangent(referenceExtrude, referenceDirY)
+        planetangent1 = pFact.AddNewPlaneTangent(referenceExtrude, referencePoint)
         objDocContainer2.InsertHybridShape(planetangent1)
         F_Main.Part1.InWorkObject = planetangent1
 
@@ -285,10 +285,10 @@ Module M_Functions
         pVisSet2.SetShow(CatVisPropertyShow.catVisPropertyNoShowAttr)
 
         F_Main.Part1.Update()
-        referenceCurve1 = F_Main.Part1.CreateReferenceFromObject(planetangent1)
+        referencePlane = F_Main.Part1.CreateReferenceFromObject(planetangent1)
         ' A direction built from a plane follows its normal, so the lettering is extruded straight
         ' out of its own plane.
-        hybridShapeDirection1 = pFact.AddNewDirection(referenceCurve1)
+        hybridShapeDirection1 = pFact.AddNewDirection(referencePlane)
 
         lengthDia = 75.9
         ' The extrusion goes 75.9 in one direction and 0 in the other, so it is one-sided.
