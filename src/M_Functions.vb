@@ -71,7 +71,6 @@ Module M_Functions
         Dim DraftingTexts As DrawingTexts
         Dim DraftingsShsSche As DrawingSheets
         Dim DraftingsheetSche As DrawingSheet
-        Dim ol As Document
 
         sketch1 = F_Main.Part1.InWorkObject
 
@@ -108,7 +107,7 @@ Module M_Functions
         ' built from the DXF file.
         DocDT.Close()
 
-        ol = Documents1.Open(dxfPath)
+        Documents1.Open(dxfPath)
         Copydoc = F_Main.CATIA.ActiveDocument
         Dim oSel1 = Copydoc.Selection
         oSel1.Clear()
@@ -149,8 +148,6 @@ Module M_Functions
         myPart = oActiveDoc.Part ' /get the part from the active document
         Dim hybridShapeFactory1 As HybridShapeFactory
         hybridShapeFactory1 = myPart.HybridShapeFactory
-        Dim hybridBodies1 As HybridBodies
-        hybridBodies1 = myPart.HybridBodies
 
         Dim SA_Sketch1 As Reference
         Dim SA_Curve1 As Reference
@@ -230,7 +227,6 @@ Module M_Functions
         Dim stSelection1 As Selection
         Dim stSelection2 As Selection
         Dim pVisSet2 As VisPropertySet
-        Dim objHybridBodies1 As HybridBodies
         Dim objDocContainer2 As Object
         pFact = F_Main.Part1.HybridShapeFactory
         stSelectionObj = F_Main.CATIA.ActiveDocument.Selection
@@ -253,7 +249,6 @@ Module M_Functions
         ' touch.
         hybridPoint = pFact.AddNewPointOnSurface(referenceExtrude, hybridShapeDirection2, 0.0)
 
-        objHybridBodies1 = F_Main.Part1.HybridBodies
         objDocContainer2 = F_Main.Sketch1.Parent.Parent
         objDocContainer2.InsertHybridShape(hybridPoint)
 

@@ -12,7 +12,6 @@ Namespace MECMOD
     Public Class Part
         Inherits AnyObject
         Public HybridShapeFactory As New HybridShapeTypeLib.HybridShapeFactory With {.Parent = Me}
-        Public HybridBodies As New HybridBodies
         Public InWorkObject As Object
         Private Counts As New Dictionary(Of String, Integer)
 
@@ -47,10 +46,6 @@ Namespace MECMOD
         Public Sub Update()
             Print()
         End Sub
-    End Class
-
-    Public Class HybridBodies
-        Inherits AnyObject
     End Class
 
     Public Class HybridBody
