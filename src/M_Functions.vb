@@ -17,7 +17,7 @@ Module M_Functions
             ' new one.
             F_Main.CATIA = GetObject(, "CATIA.Application")
             If F_Main.CATIA Is Nothing Then
-                MsgBox("Could not connect to CATIA", 16, "Error")
+                MsgBox("Could not connect to CATIA", MsgBoxStyle.Critical, "Error")
                 End
             End If
         End If
