@@ -19,7 +19,7 @@ Public Class F_Main
     '****************** Form Load  ************
     '******************************************
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub F_Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         M_Functions.ConnectCATIA()
         TempDir = System.Environment.GetEnvironmentVariable("TEMP").ToString
         Dim toolTip As New ToolTip()
